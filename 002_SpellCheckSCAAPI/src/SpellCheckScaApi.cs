@@ -1,5 +1,5 @@
 using System;
-using SCA_Lib;
+using Spellcheck;
 
 namespace SpellCheckSCA_API
 {
@@ -12,45 +12,45 @@ namespace SpellCheckSCA_API
         /// <summary>
         /// Returns a new instance on every call.
         /// </summary>
-        public SCA_Lib.SCA_API CreateScaapi()
+        public Core CreateScaapi()
         {
-            SCA_Lib.SCA_API scaApi = new SCA_Lib.SCA_API();
+            Core scaApi = new Core();
             return scaApi;
         }
 
-        public void Initilize(SCA_Lib.SCA_API sacapi)
+        public void Initilize(Core sacapi)
         {
             sacapi.SCA_Initilize();
         }
 
-        public void Release(SCA_Lib.SCA_API sacapi)
+        public void Release(Core sacapi)
         {
             sacapi.SCA_Release();
         }
 
-        public void ShutDownProcess(SCA_Lib.SCA_API sacapi)
+        public void ShutDownProcess(Core sacapi)
         {
             sacapi.SCA_ShutDownProcess();
         }
 
-        public void MessageComplete(SCA_Lib.SCA_API sacapi, bool showMsg)
+        public void MessageComplete(Core sacapi, bool showMsg)
         {
             sacapi.SCA_MessageComplete(showMsg);
         }
 
-        public bool IsBusy(SCA_Lib.SCA_API sacapi)
+        public bool IsBusy(Core sacapi)
         {
             return sacapi.SCA_IsBusy();
         }
 
-        public void SpellCheck(SCA_Lib.SCA_API sacapi, long hwnd, bool waitFlag)
+        public void SpellCheck(Core sacapi, long hwnd, bool waitFlag)
         {
             // On a 32-bit process, casting a long outside the Int32 range to IntPtr throws
             // OverflowException, so the handle must fit the process's pointer size.
             sacapi.SCA_SpellCheck((IntPtr)hwnd, waitFlag);
         }
 
-        public void StartProcess(SCA_Lib.SCA_API sacapi)
+        public void StartProcess(Core sacapi)
         {
             sacapi.SCA_StartProcess();
         }
