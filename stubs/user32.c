@@ -33,8 +33,10 @@ unsigned int GetWindowThreadProcessId(Window window, unsigned int *pid)
     long count;
     *pid = 0;
     if (XResQueryClientIds(x(), 1, &spec, &count, &ids) == Success) {
-        for (long i = 0; i < count && !*pid; i++)
-            if (XResGetClientPid(&ids[i]) > 0) *pid = XResGetClientPid(&ids[i]);
+        for (long i = 0; i < count && !*pid; i++) {
+            pid_t owner = XResGetClientPid(&ids[i]);
+            if (owner > 0) *pid = owner;
+        }
         XResClientIdsDestroy(count, ids);
     }
     return *pid;
