@@ -85,8 +85,7 @@ Public Class SpellCheckApi
     End Sub
 
     Public Function CreateScaapi() As Core
-        Dim sa As New Core
-        Return sa
+        Return New Core
     End Function
 
     'SCAPI Interface
@@ -103,9 +102,7 @@ Public Class SpellCheckApi
             If invProcessid = pid Then
                 If GetFocus.ToInt64() <> CurrentWindow Then Return False
             Else
-                Dim p As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(CInt(pid))
-                Dim pname As String = p.ProcessName
-                If pname = "sa" Then
+                If Process.GetProcessById(CInt(pid)).ProcessName = "sa" Then
                     _spellCheckerLaunched = True
                 Else
                     Return False
