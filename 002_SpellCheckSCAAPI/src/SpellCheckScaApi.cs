@@ -4,7 +4,7 @@ using Spellcheck;
 namespace SpellCheckSCA_API
 {
     /// <summary>
-    /// Stateless; every method forwards to the SCA_API instance passed in, and a null instance
+    /// Stateless; every method forwards to the Core instance passed in, and a null instance
     /// throws NullReferenceException.
     /// </summary>
     public class SpellCheckScaApi
@@ -14,8 +14,7 @@ namespace SpellCheckSCA_API
         /// </summary>
         public Core CreateScaapi()
         {
-            Core scaApi = new Core();
-            return scaApi;
+            return new Core();
         }
 
         public void Initilize(Core sacapi)
